@@ -639,13 +639,12 @@ Public Class Frm店舗別在庫
                         J = 0
                         For I = 0 To DT.Rows.Count - 1
                             DR2 = DT.Rows(I)
-                            ' In this path BUKACD keeps its default 0, so none of these stores is
-                            ' highlighted.
                             If CInt(DR2("CD")) >= intF And CInt(DR2("CD")) <= intT Then
                                 J = J + 1
                                 DR = gdtb店TENPO.NewRow
                                 DR("CD") = CInt(DR2("CD"))
                                 DR("NAME") = CStr(DR2("NM"))
+                                DR("BUKACD") = CInt(gdtbTenpo.Rows.Find(CInt(DR2("CD")))("BUKACD"))
                                 ' NO counts from 1 in the order rows follow TTL, so it equals the
                                 ' row index in gdtb店TENPO and gdtb店明細; subgdtb店明細_ADD and _UPDATE
                                 ' use it as that index.
