@@ -159,8 +159,7 @@ Public Class Frm集計明細
     End Sub
 
     Private Sub btn中止_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btn中止.Click
-        ' OracleCommand.Cancel（Npgsql の Cancel に渡る）を遅延バインディングで呼ぶ
-        Dim cmd As Object = mcmdRun
+        Dim cmd As OracleClient.OracleCommand = mcmdRun
 
         mblnStop = True
         btn中止.Enabled = False

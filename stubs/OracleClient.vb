@@ -189,6 +189,10 @@ Namespace System.Data.OracleClient
             End Set
         End Property
 
+        Public Sub Cancel()
+            mcmd.Cancel()
+        End Sub
+
         Public Property Connection As OracleConnection
             Get
                 Return mobjConnection
