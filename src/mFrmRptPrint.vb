@@ -19,8 +19,7 @@ Public Class mFrmRptPrint
             Me.Bounds = Screen.PrimaryScreen.WorkingArea
         Else
             ' 印刷・ＰＤＦは画面を出さずに処理して閉じる
-            Me.ShowInTaskbar = False
-            Me.Size = New Size(1, 1)
+            vwrReport.Visible = False
             Me.Opacity = 0
         End If
     End Sub

@@ -46,6 +46,7 @@ Public Class ReportTests
         gintIni処理店舗 = 99999
         gintIniTotalPage = 0
         With gFrmプリント範囲
+            Array.Clear(.gudt項目Data, 0, .gudt項目Data.Length)
             .gudt項目Data(1).mintFlag = 1
             .gudt項目Data(1).mstrName = "*店舗"
             .gudt項目Data(1).mintToTxtFlag = 1
