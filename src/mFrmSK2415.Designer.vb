@@ -30,7 +30,6 @@ Partial Class mFrmSK2415
         Me.BackColor = System.Drawing.Color.FromArgb(CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer))
         Me.ClientSize = New System.Drawing.Size(115, 26)
         Me.ControlBox = False
-        Me.Enabled = False
         Me.ForeColor = System.Drawing.Color.White
         Me.KeyPreview = True
         Me.MaximizeBox = False

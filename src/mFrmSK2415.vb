@@ -526,8 +526,8 @@ Public Class mFrmSK2415
             .ShowDialog()
         End With
 
-        ' This form is only a host: it is disabled, tiny and has no control box. It closes as soon
-        ' as the dialog ends, and that runs FormClosed.
+        ' This form is only a host: it is tiny and has no control box. It closes as soon as the
+        ' dialog ends, and that runs FormClosed.
         Close()
 
     End Sub
@@ -2207,7 +2207,6 @@ Public Class mFrmSK2415
                 Case 1
                     glngIni担当者 = .glngIni担当者
                     .Close()
-                    Me.Close()
                 ' Check, fetch and display run in order, and each runs only when the one before
                 ' returned True.
                 Case 12
