@@ -6,10 +6,13 @@ cd "$(dirname "$0")/.."
 bash scripts/db.sh
 dotnet build SK2415.sln -nologo -v q
 packages=$(dotnet nuget locals global-packages -l | sed 's/^global-packages: //')
-runner="$packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe"
+bin=tests/bin/Debug/net48
+# The runner sits beside the tests so that the program's start-up folder is the tests' folder.
+find "$packages"/xunit.runner.console/2.9.3/tools/net48 -maxdepth 1 -type f -exec cp -n {} "$bin"/ \;
 export MONO_IOMAP=all
+rm -f tests/bin/results.xml
 set +e
-mono "$runner" tests/bin/Debug/net48/SK2415.Tests.dll -noappdomain -parallel none -xml tests/bin/results.xml
+mono "$bin"/xunit.console.exe "$bin"/SK2415.Tests.dll -noappdomain -parallel none -xml tests/bin/results.xml
 status=$?
 set -e
 python3 - tests/bin/results.xml <<'PY'

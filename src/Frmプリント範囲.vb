@@ -214,8 +214,8 @@ Public Class Frmプリント範囲
                 intX = .mintPosX
                 intY = .mintPosY + cintY補正
 
-                ' ラベル：入力欄の左に右寄せ
-                mlbl項目(intI).Text = If(.mstrName, "").Trim
+                ' ラベル：入力欄の左に右寄せ（名称末尾の「:」は付けない。メッセージは「名称　を設定してください。」）
+                mlbl項目(intI).Text = If(.mstrName, "").Trim.TrimEnd(":"c)
                 mlbl項目(intI).Size = New Size(200, 23)
                 mlbl項目(intI).Location = New Point(intX - 204, intY)
 

@@ -72,7 +72,7 @@ Public Class FormTests
             Assert.Equal("zzzzzzzzzzzzzzz", frm.txt品番to.Text)
             Assert.False(frm.txt部門From.Visible)
             Assert.False(frm.lbl年月.Visible)
-            Assert.Equal("ブランド*:", frm.lblメーカー.Text)
+            Assert.Equal("ブランド*", frm.lblメーカー.Text)
         End Using
     End Sub
 

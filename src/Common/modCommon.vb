@@ -250,10 +250,13 @@ Public Module modCommon
     Public gFrm集計明細 As New Frm集計明細
     Public gFrmMs_Get As New clsMs_Get
 
-    ' 結果画面は表示のたびに新しく作る（Shown で明細を組み立てるため）
+    ' 結果画面は表示のたびに新しく作る（Shown で明細を組み立てるため）。前の画面はここで破棄する。
+    Private mfrm店舗別在庫 As Frm店舗別在庫
     Public ReadOnly Property gFrm店舗別在庫 As Frm店舗別在庫
         Get
-            Return New Frm店舗別在庫
+            If mfrm店舗別在庫 IsNot Nothing Then mfrm店舗別在庫.Dispose()
+            mfrm店舗別在庫 = New Frm店舗別在庫
+            Return mfrm店舗別在庫
         End Get
     End Property
 
