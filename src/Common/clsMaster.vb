@@ -29,28 +29,15 @@ Public Class clsTENPO
     ''' </summary>
     Public Function fncSQL_DataTable_Index_Get(ByVal dt As DataTable) As Boolean
         Dim cmd As OracleClient.OracleCommand = fncCommand("SELECT cd AS ""CD"", nm AS ""NM"" FROM tenpo WHERE kaisya = :kaisya ORDER BY cd")
-        Dim da As New OracleClient.OracleDataAdapter(cmd)
-        Return da.Fill(dt) > 0
+        Return New OracleClient.OracleDataAdapter(cmd).Fill(dt) > 0
     End Function
 
     ''' <summary>
     ''' 呼び出し側の表（CD Int32 主キー、BUKACD String）に店舗コードと部課コードを入れる。
     ''' </summary>
     Public Function FncBUKA_DataTable_Get(ByVal dt As DataTable) As Boolean
-        Dim cmd As OracleClient.OracleCommand = fncCommand("SELECT cd, bukacd FROM tenpo WHERE kaisya = :kaisya ORDER BY cd")
-        Dim drd As OracleClient.OracleDataReader = cmd.ExecuteReader()
-        Dim dr As DataRow
-        Try
-            While drd.Read()
-                dr = dt.NewRow
-                dr("CD") = drd.GetInt32(0)
-                dr("BUKACD") = drd.GetString(1)
-                dt.Rows.Add(dr)
-            End While
-        Finally
-            drd.Close()
-        End Try
-        Return dt.Rows.Count > 0
+        Dim cmd As OracleClient.OracleCommand = fncCommand("SELECT cd AS ""CD"", bukacd AS ""BUKACD"" FROM tenpo WHERE kaisya = :kaisya ORDER BY cd")
+        Return New OracleClient.OracleDataAdapter(cmd).Fill(dt) > 0
     End Function
 
 End Class
@@ -96,21 +83,8 @@ Public Class clsSNAME
     ''' 呼び出し側の表（MAIN Int32・SUB Int64 主キー、NM String）に会社の全行を入れる。
     ''' </summary>
     Public Function fncSQL_DataTable_Index_Get(ByVal dt As DataTable) As Boolean
-        Dim cmd As OracleClient.OracleCommand = fncCommand("SELECT main, sub, nm FROM sname WHERE kaisya = :kaisya ORDER BY main, sub")
-        Dim drd As OracleClient.OracleDataReader = cmd.ExecuteReader()
-        Dim dr As DataRow
-        Try
-            While drd.Read()
-                dr = dt.NewRow
-                dr("MAIN") = drd.GetInt32(0)
-                dr("SUB") = drd.GetInt64(1)
-                dr("NM") = drd.GetString(2)
-                dt.Rows.Add(dr)
-            End While
-        Finally
-            drd.Close()
-        End Try
-        Return dt.Rows.Count > 0
+        Dim cmd As OracleClient.OracleCommand = fncCommand("SELECT main AS ""MAIN"", sub AS ""SUB"", nm AS ""NM"" FROM sname WHERE kaisya = :kaisya ORDER BY main, sub")
+        Return New OracleClient.OracleDataAdapter(cmd).Fill(dt) > 0
     End Function
 
 End Class
