@@ -95,7 +95,10 @@ Public Class ProgramTests
     Private ReadOnly mdtmLimit As DateTime = Now.AddMinutes(3)
 
     Private Sub mtmr_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles mtmr.Tick
-        If Now > mdtmLimit Then Application.Exit()   ' a step that never comes must not hang the run
+        If Now > mdtmLimit Then   ' a step that never comes must not hang the run
+            Console.WriteLine("ProgramTests: step " & mqueSteps.Count & " from the end never came")
+            Environment.Exit(2)
+        End If
         If mqueSteps.Count = 0 OrElse Not mqueSteps.Peek().Item1.Invoke() Then Exit Sub
         mctlPost.BeginInvoke(mqueSteps.Dequeue().Item2)
     End Sub
@@ -147,13 +150,31 @@ Public Class ProgramTests
                   End Sub
         Dim MsgBoxOpen As Func(Of Boolean) = Function() fncForm("MessageBox") IsNot Nothing
 
-        Steps(Function() frm範囲.Visible, Sub() F12("0", "HQ-900", "2026/12/15"))
+        Dim strF3 As String = ""
+        Dim fncInputBox = Function() Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.Visible AndAlso f.Text = "担当者")
+        ' F3 puts the boxes back; Shift+F1 is F13 担当者, answered 42 in its input box.
+        Steps(Function() frm範囲.Visible, Sub()
+                                             frm範囲.txtメーカーFrom.Text = "77"
+                                             Key(frm範囲, Keys.F3)
+                                             strF3 = frm範囲.txtメーカーFrom.Text
+                                             Key(frm範囲, Keys.ShiftKey)
+                                             Key(frm範囲, Keys.F1)
+                                             GetType(Control).GetMethod("OnKeyUp", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(frm範囲, {New KeyEventArgs(Keys.ShiftKey)})
+                                             intDone += 1
+                                         End Sub)
+        Steps(Function() fncInputBox() IsNot Nothing, Sub()
+                                Dim frm As Form = fncInputBox()
+                                Dim ctls = frm.Controls.Cast(Of Control)
+                                ctls.OfType(Of TextBox).First().Text = "42"
+                                ctls.OfType(Of Button).First(Function(b) b.Text = "OK").PerformClick()
+                            End Sub)
+        Steps(Function() intDone = 1, Sub() F12("0", "HQ-900", "2026/12/15"))
         Steps(MsgBoxOpen, Sub() lstMsg.Add(fncMsgBox_Close()))
-        Steps(Function() intDone = 1, Sub() F12("10", " ", "2026/12/15"))
+        Steps(Function() intDone = 2, Sub() F12("10", " ", "2026/12/15"))
         Steps(MsgBoxOpen, Sub() lstMsg.Add(fncMsgBox_Close()))
-        Steps(Function() intDone = 2, Sub() F12("10", "HQ-900", "2026/11/30"))
+        Steps(Function() intDone = 3, Sub() F12("10", "HQ-900", "2026/11/30"))
         Steps(MsgBoxOpen, Sub() lstMsg.Add(fncMsgBox_Close()))
-        Steps(Function() intDone = 3, Sub() F12("10", "HQ-900", "2026/12/15"))
+        Steps(Function() intDone = 4, Sub() F12("10", "HQ-900", "2026/12/15"))
         Steps(Function()
                   frm結果 = fncForm("店舗別在庫")
                   If frm結果 Is Nothing Then Return False
@@ -182,17 +203,15 @@ Public Class ProgramTests
                   Key(frm結果, Keys.F8)
                   Key(frm結果, Keys.F1)
               End Sub)
-        Steps(Function() intDone = 4, Sub()
-                                          frm範囲.glngIni担当者 = 42
-                                          Key(frm範囲, Keys.F1)
-                                      End Sub)
+        Steps(Function() intDone = 5, Sub() Key(frm範囲, Keys.F1))
         Dim frm集計 As Form = gFrm集計明細
         mtmr.Start()
         mFrmSK2415.Main()
-        frm範囲.Dispose()
         frm集計.Dispose()
 
         Assert.Equal(0, mqueSteps.Count)
+        Assert.Equal("0", strF3)
+        Assert.Equal("00042", frm範囲.CntHP.mcntHP_NAME(8))
         Assert.Contains("ブランド　を設定してください。", lstMsg(0))
         Assert.Contains("品番　を設定してください。", lstMsg(1))
         Assert.Contains(fncMsg(15), lstMsg(2))
@@ -214,6 +233,7 @@ Public Class ProgramTests
         Assert.Contains("<Xml担当者>00042</Xml担当者>", strIni)
         Assert.Contains("<XmlCSV_WRITE_PATHLast>" & Path.GetTempPath().TrimEnd("/"c) & "</XmlCSV_WRITE_PATHLast>", strIni)
         Assert.True(File.Exists(mstrDef))
+        frm範囲.Dispose()
     End Sub
 
 End Class
