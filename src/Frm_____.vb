@@ -1127,7 +1127,7 @@ Public Class Frm店舗別在庫
         Dim intCount As Integer
         ' CSVデータ 明細データ 件数取得（１枚目）
         intCount = 0
-        Me.CntFP.mcntFPintPbar(0) = gdtbMain_Total.Rows.Count
+        Me.CntFP.mcntFPintPbar(0) = gobjCsvAry.Count
         Me.CntFP.mcntFPintPbar(1) = intCount
 
         ' CSVデータ　書き込み

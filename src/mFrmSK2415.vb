@@ -1021,6 +1021,8 @@ Public Class mFrmSK2415
 
         With gFrm集計明細
             .subPara_new()
+            ' 検索ＳＱＬ（Where）作成：店舗・部門・季節
+            Call sub集計明細_共通項目作成_2()
             .gintDataTableNo = 1
             .gintBaraType = 0
             .gblnFrmDisp = True
