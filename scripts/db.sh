@@ -1,6 +1,7 @@
 #!/usr/bin/env bash
 # Database for SK2415: starts Debian's PostgreSQL cluster when it is down, creates role and
-# database sk2415 when missing and loads src/SQL/SK2415.sql (as role sk2415). Run as root.
+# database sk2415 when missing and loads src/SQL/SK2415.sql (as role sk2415) into a database that
+# has no tables yet, so the user's data stays. Run as root.
 set -e
 cd "$(dirname "$0")/.."
 
@@ -26,6 +27,11 @@ if [ "$(su postgres -c "psql -qAtc \"select 1 from pg_database where datname='sk
   su postgres -c "createdb -O sk2415 -E UTF8 -T template0 sk2415"
 fi
 
-PGPASSWORD=sk2415 psql -q -v ON_ERROR_STOP=1 -h localhost -U sk2415 -d sk2415 \
+export PGPASSWORD=sk2415
+if [ "$(psql -qAt -h localhost -U sk2415 -d sk2415 -c "select to_regclass('msg') is not null")" = "t" ]; then
+  echo "database sk2415 up"
+  exit 0
+fi
+psql -q -v ON_ERROR_STOP=1 -h localhost -U sk2415 -d sk2415 \
   -c 'SET client_min_messages = warning' -f src/SQL/SK2415.sql
 echo "database sk2415 loaded"
