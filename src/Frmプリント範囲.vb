@@ -144,7 +144,7 @@ Public Class Frmプリント範囲
 
 #Region "項目の組立"
 
-    ' 項目番号 → 名前の対応（gudt項目Data の添字）
+    ' 項目番号 → 名前の対応（gudt項目Data の添字）。どれも非表示で画面に置く（InitializeComponent から）。
     Private Sub sub項目_配列Set()
         Dim lbl() As Label = {Nothing, lbl店舗, lbl年月, lbl日付, lbl大分類, lbl分類, lbl部門, lbl仕入先, lblメーカー, lbl商品,
                               lbl得意先, lbl担当者, lblクラス, lbl委託, lblレポート, lblレジ, lbl品番, lblカラー, lblサイズ, lbl季節,
@@ -160,6 +160,15 @@ Public Class Frmプリント範囲
         mlbl項目 = lbl
         mtxtFrom = txtF
         mtxtTo = txtT
+        For intI As Integer = 1 To cint項目MAX
+            For Each ctl As Control In New Control() {lbl(intI), txtF(intI), txtT(intI)}
+                ctl.Visible = False
+                ctl.TabStop = False
+                ctl.Font = New Font("ＭＳ ゴシック", 12.0!, FontStyle.Regular, GraphicsUnit.Point, CType(128, Byte))
+                Me.Controls.Add(ctl)
+            Next
+            lbl(intI).TextAlign = ContentAlignment.MiddleRight
+        Next
     End Sub
 
     ' 日付項目（yyyymmdd を 0000/00/00 で表示）
@@ -186,8 +195,6 @@ Public Class Frmプリント範囲
         Dim intW As Integer
         Dim intGot As Integer
         Dim btn As Button
-
-        Call sub項目_配列Set()
 
         For intI = 1 To cint項目MAX
             mlbl範囲(intI) = New Label
@@ -408,7 +415,6 @@ Public Class Frmプリント範囲
         Dim intI As Integer
         Dim lngToday As Long
 
-        If mtxtFrom(1) Is Nothing Then Call sub項目_配列Set()
         If gintSTART_Date > 0 Then
             lngToday = gintSTART_Date
         Else
