@@ -62,39 +62,28 @@ Namespace DataDynamics.ActiveReports
         Public Property LineWeight As Single = 1.0!
     End Class
 
-    Public Class ControlCollection
-        Implements IEnumerable
+    ''' <summary>Controls or sections, by index and by name (names compare without case).</summary>
+    Public Class NamedCollection(Of T)
+        Inherits System.Collections.ObjectModel.Collection(Of T)
 
-        Private mlst As New List(Of ARControl)
+        Private ReadOnly mfncName As Func(Of T, String)
 
-        Public Sub Add(ByVal ctl As ARControl)
-            mlst.Add(ctl)
+        Friend Sub New(ByVal fncName As Func(Of T, String))
+            mfncName = fncName
         End Sub
 
-        Default Public ReadOnly Property Item(ByVal index As Integer) As ARControl
+        Default Public Overloads ReadOnly Property Item(ByVal name As String) As T
             Get
-                Return mlst(index)
+                Return Me.FirstOrDefault(Function(x) String.Equals(mfncName(x), name, StringComparison.OrdinalIgnoreCase))
             End Get
         End Property
+    End Class
 
-        Default Public ReadOnly Property Item(ByVal name As String) As ARControl
-            Get
-                For Each ctl As ARControl In mlst
-                    If String.Equals(ctl.Name, name, StringComparison.OrdinalIgnoreCase) Then Return ctl
-                Next
-                Return Nothing
-            End Get
-        End Property
-
-        Public ReadOnly Property Count As Integer
-            Get
-                Return mlst.Count
-            End Get
-        End Property
-
-        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return mlst.GetEnumerator()
-        End Function
+    Public Class ControlCollection
+        Inherits NamedCollection(Of ARControl)
+        Public Sub New()
+            MyBase.New(Function(ctl) ctl.Name)
+        End Sub
     End Class
 
     '==========================================================================================
@@ -149,42 +138,10 @@ Namespace DataDynamics.ActiveReports
     End Class
 
     Public Class SectionCollection
-        Implements IEnumerable
-
-        Private mlst As New List(Of Section)
-
-        Friend Sub Add(ByVal sec As Section)
-            mlst.Add(sec)
+        Inherits NamedCollection(Of Section)
+        Public Sub New()
+            MyBase.New(Function(sec) sec.Name)
         End Sub
-
-        Friend Sub Clear()
-            mlst.Clear()
-        End Sub
-
-        Default Public ReadOnly Property Item(ByVal index As Integer) As Section
-            Get
-                Return mlst(index)
-            End Get
-        End Property
-
-        Default Public ReadOnly Property Item(ByVal name As String) As Section
-            Get
-                For Each sec As Section In mlst
-                    If String.Equals(sec.Name, name, StringComparison.OrdinalIgnoreCase) Then Return sec
-                Next
-                Return Nothing
-            End Get
-        End Property
-
-        Public ReadOnly Property Count As Integer
-            Get
-                Return mlst.Count
-            End Get
-        End Property
-
-        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return mlst.GetEnumerator()
-        End Function
     End Class
 
 End Namespace
