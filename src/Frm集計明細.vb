@@ -6,7 +6,6 @@ Option Explicit On
 ''' urtzm 売上・zaitz 在庫訂正）を一本のＳＱＬで集計し、gudtOutTable_1 に返す。
 ''' ShowDialog は「データーを抽出中です。」と中止キーを出して抽出し、終われば閉じる。
 ''' エラー（メッセージの後）または中止で gblnCancel = True。
-''' 画面を出さずに抽出するときは fncQuery_Run。
 ''' </summary>
 Public Class Frm集計明細
 
@@ -116,15 +115,6 @@ Public Class Frm集計明細
         gudtOutTable_1 = New DataTable
         mstrSQL_Where = ""
     End Sub
-
-    ''' <summary>
-    ''' 画面を出さずに抽出する。正常 True。エラー（メッセージ表示）で False、gblnCancel = True。
-    ''' </summary>
-    Public Function fncQuery_Run() As Boolean
-        mblnStop = False
-        gblnCancel = False
-        Return fncQuery_End(fncQuery_Exec(fncSQL_Make()))
-    End Function
 
     Private Sub Frm集計明細_VisibleChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.VisibleChanged
         ' ShowDialog のたびに（Shown は初回しか来ないため）表示されてから抽出を始める
