@@ -152,13 +152,16 @@ Public Class ProgramTests
 
         Dim strF3 As String = ""
         Dim fncInputBox = Function() Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.Visible AndAlso f.Text = "担当者")
-        ' F3 puts the boxes back; Shift+F1 is F13 担当者, answered 42 in its input box.
+        ' F3 puts the boxes back; Shift+F1 is F13 担当者, answered 42 in its input box; Shift+F5 is
+        ' F17 設定, answered with printer PRN-SK.
         Steps(Function() frm範囲.Visible, Sub()
                                              frm範囲.txtメーカーFrom.Text = "77"
                                              Key(frm範囲, Keys.F3)
                                              strF3 = frm範囲.txtメーカーFrom.Text
                                              Key(frm範囲, Keys.ShiftKey)
                                              Key(frm範囲, Keys.F1)
+                                             Key(frm範囲, Keys.ShiftKey)
+                                             Key(frm範囲, Keys.F5)
                                              GetType(Control).GetMethod("OnKeyUp", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(frm範囲, {New KeyEventArgs(Keys.ShiftKey)})
                                              intDone += 1
                                          End Sub)
@@ -168,6 +171,11 @@ Public Class ProgramTests
                                 ctls.OfType(Of TextBox).First().Text = "42"
                                 ctls.OfType(Of Button).First(Function(b) b.Text = "OK").PerformClick()
                             End Sub)
+        Steps(Function() fncForm("設定") IsNot Nothing, Sub()
+                                                            Dim frm As FrmSK2415_設定 = fncForm("設定")
+                                                            frm.cmbプリンター.Text = "PRN-SK"
+                                                            frm.btnOK.PerformClick()
+                                                        End Sub)
         Steps(Function() intDone = 1, Sub() F12("0", "HQ-900", "2026/12/15"))
         Steps(MsgBoxOpen, Sub() lstMsg.Add(fncMsgBox_Close()))
         Steps(Function() intDone = 2, Sub() F12("10", " ", "2026/12/15"))
@@ -212,6 +220,8 @@ Public Class ProgramTests
         Assert.Equal(0, mqueSteps.Count)
         Assert.Equal("0", strF3)
         Assert.Equal("00042", frm範囲.CntHP.mcntHP_NAME(8))
+        Assert.Equal("PRN-SK", frm範囲.CntHP.mcntHP_NAME(11))
+        Assert.Equal("PRN-SK", gstrPrinterNm)
         Assert.Contains("ブランド　を設定してください。", lstMsg(0))
         Assert.Contains("品番　を設定してください。", lstMsg(1))
         Assert.Contains(fncMsg(15), lstMsg(2))
@@ -228,11 +238,11 @@ Public Class ProgramTests
                       "2,駅前店,20261215,10,ブランドＡ,HQ-900,シャツ,ブラック,Ｍ,1,5,4,ブラック,Ｌ,0,0,0,ホワイト,Ｍ,0,0,0,ホワイト,Ｌ,2,7,5",
                       "3,郊外店,20261215,10,ブランドＡ,HQ-900,シャツ,ブラック,Ｍ,0,0,0,ブラック,Ｌ,1,3,2,ホワイト,Ｍ,0,0,2,ホワイト,Ｌ,0,0,0"},
                      strLines.Skip(3).ToArray())
-        ' F1 wrote the staff code and the CSV folder back; the definition file was made at start.
+        ' F1 wrote the staff code and the CSV folder back; the definition file, made at start, holds the F17 printer.
         Dim strIni As String = File.ReadAllText(mstrIni, Shift_JIS)
         Assert.Contains("<Xml担当者>00042</Xml担当者>", strIni)
         Assert.Contains("<XmlCSV_WRITE_PATHLast>" & Path.GetTempPath().TrimEnd("/"c) & "</XmlCSV_WRITE_PATHLast>", strIni)
-        Assert.True(File.Exists(mstrDef))
+        Assert.Contains("<Xmlプリンター>PRN-SK</Xmlプリンター>", File.ReadAllText(mstrDef, Shift_JIS))
         frm範囲.Dispose()
     End Sub
 
