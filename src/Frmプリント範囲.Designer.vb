@@ -9,6 +9,11 @@ Partial Class Frmプリント範囲
             If disposing AndAlso components IsNot Nothing Then
                 components.Dispose()
             End If
+            If disposing Then
+                For Each frm As Form In {gFrm店舗選択, gFrm部門選択, gFrm仕入選択, gFrmメーカー選択, gFrm季節選択}
+                    frm.Dispose()
+                Next
+            End If
         Finally
             MyBase.Dispose(disposing)
         End Try

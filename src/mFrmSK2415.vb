@@ -135,7 +135,9 @@ Public Class mFrmSK2415
         gobjSname = Nothing
         gobjHinban = Nothing
         gFrmMs_Get = Nothing
+        gFrm集計明細.Dispose()
         gFrm集計明細 = Nothing
+        gFrmプリント範囲.Dispose()
         gFrmプリント範囲 = Nothing
 
     End Sub
@@ -1520,6 +1522,7 @@ Public Class mFrmSK2415
         With gFrm店舗別在庫
             ' The result screen is modal. The bar is reset only after it closes.
             .ShowDialog()
+            .Dispose()
         End With
 
         With gFrmプリント範囲
@@ -2201,6 +2204,7 @@ Public Class mFrmSK2415
                 Case 17
                     Dim frmsub As New FrmSK2415_設定
                     frmsub.ShowDialog()
+                    frmsub.Dispose()
                     frmsub = Nothing
                     .CntFP.cntsubFP_Disp(1)
 

@@ -215,7 +215,6 @@ Public Class ProgramTests
         Dim frm集計 As Form = gFrm集計明細
         mtmr.Start()
         mFrmSK2415.Main()
-        frm集計.Dispose()
 
         Assert.Equal(0, mqueSteps.Count)
         Assert.Equal("0", strF3)
@@ -243,7 +242,8 @@ Public Class ProgramTests
         Assert.Contains("<Xml担当者>00042</Xml担当者>", strIni)
         Assert.Contains("<XmlCSV_WRITE_PATHLast>" & Path.GetTempPath().TrimEnd("/"c) & "</XmlCSV_WRITE_PATHLast>", strIni)
         Assert.Contains("<Xmlプリンター>PRN-SK</Xmlプリンター>", File.ReadAllText(mstrDef, Shift_JIS))
-        frm範囲.Dispose()
+        ' F1 disposed the session's forms; none is left to a finalizer.
+        Assert.True(frm集計.IsDisposed AndAlso frm範囲.IsDisposed AndAlso frm範囲.gFrm店舗選択.IsDisposed)
     End Sub
 
 End Class

@@ -250,13 +250,10 @@ Public Module modCommon
     Public gFrm集計明細 As New Frm集計明細
     Public gFrmMs_Get As New clsMs_Get
 
-    ' 結果画面は表示のたびに新しく作る（Shown で明細を組み立てるため）。前の画面はここで破棄する。
-    Private mfrm店舗別在庫 As Frm店舗別在庫
+    ' 結果画面は表示のたびに新しく作る（Shown で明細を組み立てるため）。閉じた画面は sub表示実行 が破棄する。
     Public ReadOnly Property gFrm店舗別在庫 As Frm店舗別在庫
         Get
-            If mfrm店舗別在庫 IsNot Nothing Then mfrm店舗別在庫.Dispose()
-            mfrm店舗別在庫 = New Frm店舗別在庫
-            Return mfrm店舗別在庫
+            Return New Frm店舗別在庫
         End Get
     End Property
 
