@@ -1699,8 +1699,8 @@ Public Class mFrmSK2415
         RowFind = gdtbHINBAN.NewRow
         RowFind("MAKER") = gItemData.intMaker
         RowFind("HINBAN") = gItemData.strHINBAN
-        RowFind("DKIN") = CDec(dROW("TENPOJAN_URKEI"))
-        RowFind("UKIN") = CDec(dROW("TENPOJAN_DKEI"))
+        RowFind("DKIN") = CDec(dROW("TENPOJAN_DKEI"))
+        RowFind("UKIN") = CDec(dROW("TENPOJAN_URKEI"))
         RowFind("NAME") = CStr(dROW("TENPOJAN_NAME"))
         '（品番用）
         Call subhinban_UpDate(RowFind, dROW)

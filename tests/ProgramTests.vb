@@ -40,8 +40,8 @@ Public Class ProgramTests
         Exec("INSERT INTO sname (kaisya, main, sub, nm, value1) VALUES (:k, 8, 1, 'ブラック', 0), (:k, 8, 2, 'ホワイト', 0)," &
              " (:k, 6, 1, 'Ｍ', 0), (:k, 6, 2, 'Ｌ', 0), (:k, 999, 55, '', 1), (:k, 999, 399, '', 1)")
         Exec("INSERT INTO msg (kaisya, no, msg1) SELECT :k, no, msg1 FROM msg WHERE kaisya = 1")
-        Exec("INSERT INTO syohn (kaisya, jan, maker, hinban, color, size, name) VALUES (:k, 11, 10, 'HQ-900', 1, 1, 'シャツ')," &
-             " (:k, 12, 10, 'HQ-900', 1, 2, 'シャツ'), (:k, 21, 10, 'HQ-900', 2, 1, 'シャツ'), (:k, 22, 10, 'HQ-900', 2, 2, 'シャツ')")
+        Exec("INSERT INTO syohn (kaisya, jan, maker, hinban, color, size, name, jodai, gedai) VALUES (:k, 11, 10, 'HQ-900', 1, 1, 'シャツ', 5000, 2500)," &
+             " (:k, 12, 10, 'HQ-900', 1, 2, 'シャツ', 5000, 2500), (:k, 21, 10, 'HQ-900', 2, 1, 'シャツ', 5000, 2500), (:k, 22, 10, 'HQ-900', 2, 2, 'シャツ', 5000, 2500)")
         Exec("INSERT INTO sitzm (kaisya, tenpo, hiduke, jan, kubun, kosu) VALUES (:k, 1, 20261201, 11, 0, 10), (:k, 1, 20261201, 12, 0, 8)," &
              " (:k, 1, 20261201, 21, 0, 6), (:k, 1, 20261201, 22, 0, 4), (:k, 2, 20261202, 11, 0, 5), (:k, 2, 20261202, 22, 0, 7)," &
              " (:k, 3, 20261203, 12, 0, 3), (:k, 1, 20261205, 11, 1, 2), (:k, 1, 20261220, 11, 0, 50)")
@@ -228,6 +228,8 @@ Public Class ProgramTests
         Assert.Equal(New Decimal(,) {{4, 15, 9, 1, 11, 9, 0, 6, 6, 2, 11, 9}, {3, 10, 5, 0, 8, 7, 0, 6, 4, 0, 4, 4},
                                      {1, 5, 4, 0, 0, 0, 0, 0, 0, 2, 7, 5}, {0, 0, 0, 1, 3, 2, 0, 0, 2, 0, 0, 0}}, decGrid)
         Assert.Equal("駅前店,ブラック,Ｌ", strCaption)
+        ' The item table holds the cost (下代) in DKIN and the retail price (上代) in UKIN.
+        Assert.Equal({2500D, 5000D}, {CDec(gdtbHINBAN.Rows(0)("DKIN")), CDec(gdtbHINBAN.Rows(0)("UKIN"))})
         Assert.Equal(Color.Cyan, colBranch)
         Assert.Equal(fncMsg(23), strCancelMsg)
         Assert.False(blnCancelFile)
