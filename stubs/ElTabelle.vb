@@ -2,7 +2,7 @@
 ' It holds only what the result screen Frm店舗別在庫 calls: a template of columns, three header rows
 ' (captions, colours, heights, merges) and one template row of keyed cells, the values per MRow, and
 ' a custom-painted view with frozen columns/rows and scroll bars. TemplateData is what the designer
-' loads from Frm_____.resx: a short text read by its TypeConverter (see TemplateData).
+' loads from Frm店舗別在庫.resx: a short text read by its TypeConverter (see TemplateData).
 Imports System.ComponentModel
 Imports System.Drawing.Drawing2D
 Imports System.Globalization
