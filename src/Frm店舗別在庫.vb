@@ -28,7 +28,7 @@ Public Class Frm店舗別在庫
 
 #Region "Form関連のEvents"
 
-    Private Sub Frm店舗SKU分析_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
+    Private Sub Frm店舗別在庫_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         If e.KeyCode = Keys.ShiftKey Then
             CntFP.cntsubFP_Disp(2) '共通Frmのキーイベントをコール
         ElseIf e.KeyCode >= Keys.F1 And e.KeyCode <= Keys.F24 Then
@@ -38,13 +38,13 @@ Public Class Frm店舗別在庫
         End If
     End Sub
 
-    Private Sub Frm店舗SKU分析_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyUp
+    Private Sub Frm店舗別在庫_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyUp
         If e.KeyCode = Keys.ShiftKey Then
             CntFP.cntsubFP_Disp(1) '共通Frmのキーイベントをコール
         End If
         e.Handled = True
     End Sub
-    Private Sub Frm店舗SKU分析_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub Frm店舗別在庫_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         Dim MKA(0) As GrapeCity.Win.ElTabelle.MKeyAction
         ' The wait cursor is reset at the end of Shown, after the sheet is filled.
         Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
@@ -57,7 +57,7 @@ Public Class Frm店舗別在庫
 
 
     End Sub
-    Private Sub Frm店舗SKU分析_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
+    Private Sub Frm店舗別在庫_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
         Dim I As Integer
 
         ' gHeaderTitle also names the CSV and PDF files.

@@ -366,7 +366,7 @@ Public Class mFrmSK2415
 
     End Sub
 
-    Private Sub FrmSK2415_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
+    Private Sub mFrmSK2415_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
 
         With gFrmプリント範囲
             '共通処理イベント宣言
