@@ -1337,7 +1337,7 @@ Public Class mFrmSK2415
                 ' In any-store mode, a store field whose flag is not 1 falls back to the free
                 ' store selection and focus goes to the date range field. Outside any-store mode
                 ' the store is fixed, so focus starts on the date.
-                If .gudt項目Data(1).mintFlag = CShort(1) Then
+                If .gudt項目Data(1).mintFlag = 1 Then
                     .txt店舗From.Focus()
                 Else
                     .txt年月日From.Focus()
