@@ -285,7 +285,7 @@ Public Class Frm店舗別在庫
         ' colours need the filled rows.
         subgdtb店明細縦Total_SET()
         Call subMrs明細_Init()
-        Call subMrs明細_Date_set()
+        Call subMrs明細_Data_set()
         ' Row 0 is TTL.
         mrs明細.MRows(0).BackColor = Color.PaleGreen
         ' Starts at 1 so TTL stays green; sheet row intI is gdtb店TENPO row intI, and BUKACD 1
@@ -517,7 +517,7 @@ Public Class Frm店舗別在庫
     ''' Copies gdtb店明細 into the sheet by cell key; the sheet starts empty and rows follow gdtb店明細
     ''' rows, TTL first.
     ''' </summary>
-    Private Sub subMrs明細_Date_set()
+    Private Sub subMrs明細_Data_set()
         Dim intI As Integer
         Dim intJ As Integer
         Dim DR As DataRow
@@ -698,7 +698,7 @@ Public Class Frm店舗別在庫
         gdtb店明細.Columns.Add("TITLE", GetType(String))
         gdtb店明細.Columns("TITLE").DefaultValue = ""
 
-        ' The _00 columns are never filled and stay 0; they exist because subMrs明細_Date_set reads
+        ' The _00 columns are never filled and stay 0; they exist because subMrs明細_Data_set reads
         ' from index 0.
         gdtb店明細.Columns.Add("U_00", GetType(Decimal))
         gdtb店明細.Columns("U_00").DefaultValue = 0
@@ -788,7 +788,7 @@ Public Class Frm店舗別在庫
                 .ColumnHeaders.SetColumnWidth(intP + 1, 50)
                 .ColumnHeaders.SetColumnWidth(intP + 2, 50)
 
-                ' The keys match the gdtb店明細 column names; subMrs明細_Date_set writes cells by these
+                ' The keys match the gdtb店明細 column names; subMrs明細_Data_set writes cells by these
                 ' keys.
                 .Cells(intP, 0).Key = strU
                 .Cells(intP + 1, 0).Key = strS
@@ -806,7 +806,7 @@ Public Class Frm店舗別在庫
                 .Cells(intP + 2, 0).DisabledForeColor = System.Drawing.Color.Blue
             Next
         End With
-        ' The edited template is assigned back, and this must happen before subMrs明細_Date_set
+        ' The edited template is assigned back, and this must happen before subMrs明細_Data_set
         ' writes cells by key.
         mrs明細.Template = mobjTemplate
         ' Merging needs colour names; with no colour counted the colour row is hidden anyway.

@@ -464,7 +464,7 @@ Public Class RptSK2415_Out
         Dim dtbTemp As DataTable
 
         Dim strSort As String = " POSY "
-        Call subdtbTilet_New_Set(dtbTitle)
+        Call subdtbTitle_New_Set(dtbTitle)
 
         ' -1 means no row yet. Each added row raises it by one, so it ends as the last row index.
         ' With three criteria chosen it ends at 2.
@@ -520,7 +520,7 @@ Public Class RptSK2415_Out
     ''' TO or TOFLAG holds "" and 0, never DBNull. That lets Sub検索条件設定 apply CInt to TOFLAG and
     ''' assign TO to a label without a null check.
     ''' </summary>
-    Private Sub subdtbTilet_New_Set(ByRef dtbtitle As DataTable)
+    Private Sub subdtbTitle_New_Set(ByRef dtbtitle As DataTable)
 
         '項目データ格納領域　初期設定
         dtbtitle.Clear()

@@ -221,7 +221,7 @@ Public Class mFrmSK2415
         gintIni端末 = gobjCommDB.Xml初期設定.Xml端末
         gstrIni端末名称 = gobjCommDB.Xml初期設定.Xml端末名称
         glngIni担当者 = gobjCommDB.Xml初期設定.Xml担当者
-        gintInt複数起動 = gobjCommDB.Xml初期設定.Xml複数起動
+        gintIni複数起動 = gobjCommDB.Xml初期設定.Xml複数起動
         gstrIniオラクル = gobjCommDB.Xml初期設定.Xmlオラクル
         gstrIniCSV_READ_PATH = gobjCommDB.Xml初期設定.XmlCSV_READ_PATH
         gstrIniCSV_READ_PATHLast = gobjCommDB.Xml初期設定.XmlCSV_READ_PATHLast
@@ -537,10 +537,10 @@ Public Class mFrmSK2415
     Private Sub subCommand_処理()
         ' An empty first command-line field gives processing type 0. Val turns a non-numeric field
         ' into 0 and reads a leading number, so "3x" gives 3.
-        If gudtCommandData(1).mstrConnand = "" Then
+        If gudtCommandData(1).mstrCommand = "" Then
             gint処理タイプ = 0
         Else
-            gint処理タイプ = Val(gudtCommandData(1).mstrConnand)
+            gint処理タイプ = Val(gudtCommandData(1).mstrCommand)
         End If
 
     End Sub
@@ -871,15 +871,15 @@ Public Class mFrmSK2415
 
             Select Case intI
                 Case 0
-                    gudtCommandData(1).mstrConnand = strData(0)               'フォーマット名
+                    gudtCommandData(1).mstrCommand = strData(0)               'フォーマット名
                 Case 1
-                    gudtCommandData(2).mstrConnand = strData(1)               '引数１
+                    gudtCommandData(2).mstrCommand = strData(1)               '引数１
                 Case 2
-                    gudtCommandData(3).mstrConnand = strData(2)               '引数２
+                    gudtCommandData(3).mstrCommand = strData(2)               '引数２
                 Case 3
-                    gudtCommandData(4).mstrConnand = strData(3)               '引数３
+                    gudtCommandData(4).mstrCommand = strData(3)               '引数３
                 Case 4
-                    gudtCommandData(5).mstrConnand = strData(4)               '引数４
+                    gudtCommandData(5).mstrCommand = strData(4)               '引数４
             End Select
         Next
 
