@@ -967,7 +967,6 @@ Public Class Frm店舗別在庫
 
     'ＣＳＶ出力　処理　メソッド
     Private Sub subＣＳＶ書出処理()
-        Dim retValue As String          '書き出しファイル名
         Dim returnValue As Integer      '書き出し結果
         '印刷中メッセージ表示
         With gobjCommDB
@@ -995,7 +994,6 @@ Public Class Frm店舗別在庫
         gobjCommDB.mstrCSV_Write_Filter_Chk = ".CSV"
         gobjCommDB.pfcCSV_Write_Main()
 
-        retValue = gobjCommDB.mstrCSV_Write_File_Name
         returnValue = gobjCommDB.mintCSV_Write_Status
         ' Status 0 writes the title line, the headers, then one line per store, stopping at the
         ' first failure.
@@ -1182,10 +1180,8 @@ Public Class Frm店舗別在庫
         gobjCommDB.mstrCSV_Write_Filter_Chk = ".PDF"
         gobjCommDB.pfcCSV_Write_Main()
 
-        Dim retValue As String          '書き出しファイル名
         Dim returnValue As Integer      '書き出し結果
 
-        retValue = gobjCommDB.mstrCSV_Write_File_Name
         returnValue = gobjCommDB.mintCSV_Write_Status
         If returnValue = 0 Then
 

@@ -969,7 +969,6 @@ Public Class mFrmSK2415
     Private Function FncTANAKAN_Data_Set() As Boolean
 
         Dim blnFlag As Boolean = True
-        Dim strSQL_Where As String
 
         With gFrm集計明細
             .subPara_new()
@@ -996,8 +995,6 @@ Public Class mFrmSK2415
             Call sub集計明細_共通項目作成_1()
 
             .ShowDialog()
-
-            strSQL_Where = .mstrSQL_Where
 
             ' The row count is taken before the cancel check, so it is set even when the user
             ' cancelled.
@@ -1178,8 +1175,6 @@ Public Class mFrmSK2415
 
         Dim blnFlag As Boolean = True
         Dim objTANAKAN_SUB As clsTANAKAN_SUB.mclsTANAKAN_SUB
-        Dim intMAX As Integer = gdtbWORK.Rows.Count - 1
-        Dim KeyValue(2) As Object
 
         If blnFlag = True Then
             ' The item table is built from gdtbWORK before the work table goes to the CSV helper.
@@ -1516,8 +1511,6 @@ Public Class mFrmSK2415
 
     End Sub
     Private Sub sub表示実行()
-        Dim lngType As Long = 0
-
         '店舗別在庫画面表示
         With gFrm店舗別在庫
             ' The result screen is modal. The bar is reset only after it closes.
@@ -1711,14 +1704,12 @@ Public Class mFrmSK2415
 
     Private Sub subhinban_UpDate(ByVal RowFind As System.Data.DataRow, ByVal dROW As System.Data.DataRow)
         Dim intSSKB As Integer
-        Dim intESKB As Integer
         Dim intUSKB As Integer
 
         ' SSDATE keeps the smallest TENPO JAN_UKEI_S seen for the item, and 0 means not yet set.
         ' For example, values 305, 210 and 410 leave 210. A source value of 0 also overwrites a
         ' set value, and the next row then treats the column as unset again.
         intSSKB = CInt(RowFind("SSDATE"))
-        intESKB = CInt(RowFind("ESDATE"))
         intUSKB = CInt(dROW("TENPOJAN_UKEI_S"))
 
         If intSSKB = 0 Or intSSKB > intUSKB Then
@@ -2057,7 +2048,6 @@ Public Class mFrmSK2415
     End Sub
 
     Private Function Fncデータ取得実行() As Boolean
-        Dim mstrSQL_Where As String = ""
         Dim blnFlag As Boolean = True
 
         'SQL文設定
